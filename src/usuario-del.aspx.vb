@@ -83,10 +83,10 @@ Public Class UsuarioDel
                 lbl_Clave.Text = " "
             End If
             For Each cat In ds_Categorias.Tables(0).Rows
-                lbl_Categoria.Text = Server.HtmlEncode(CStr(cat("usc_Descripcion")))
+                If cat("usc_Codigo") = dat("usu_Categoria") Then lbl_Categoria.Text = Server.HtmlEncode(CStr(cat("usc_Descripcion")))
             Next
             For Each adm In ds_Admin.Tables(0).Rows
-                lbl_AdminPais.Text = Server.HtmlEncode(CStr(adm("usa_Descripcion")))
+                If adm("usa_Codigo") = dat("usu_Administra") Then lbl_AdminPais.Text = Server.HtmlEncode(CStr(adm("usa_Descripcion")))
             Next
             If dat("usu_Activo") Then
                 img_Activo.ImageUrl = "imagenes/si.gif"
