@@ -28,7 +28,7 @@ Module Pruebas
     End Sub
 
     Sub Main()
-        Dim obj_Comun As New CookieContainer, obj_Admin As New CookieContainer
+        Dim obj_Comun, obj_Admin As New CookieContainer
         Dim str_Pagina As String = "usuario-del.aspx?Usuario=juan&Orden=2"
         Probar(Pedir(obj_Comun, str_Pagina).StartsWith("/Index.htm"))
         Pedir(obj_Comun, "login.aspx", "Usuario=admin&Clave=mala")
