@@ -78,7 +78,7 @@ Public Class UsuarioDel
                 lbl_Usuario.Text = " "
             End If
             If Not IsDBNull(dat("usu_Clave")) Then
-                lbl_Clave.Text = Server.HtmlEncode(CStr(dat("usu_Clave")))
+                lbl_Clave.Text = "********"
             Else
                 lbl_Clave.Text = " "
             End If

@@ -37,7 +37,7 @@ Module Pruebas
         Probar(Pedir(obj_Comun, str_Pagina).StartsWith("/Index.htm"))
         Probar(Pedir(obj_Admin, "login.aspx", "Usuario=admin&Clave=admin").StartsWith("/usuarios.aspx"))
         Dim str_Html As String = Pedir(obj_Admin, str_Pagina)
-        Probar(str_Html Like "*>Juan<*>Lector<*>Argentina<*si.gif*")
+        Probar(str_Html Like "*>Juan<*>[*]*>Lector<*>Argentina<*si.gif*")
         Probar(Pedir(obj_Admin, str_Pagina, Enviar(str_Html, "btn_Cancelar=Cancelar")).StartsWith("/usuarios.aspx?Orden=2") And Pedir(obj_Admin, str_Pagina).Contains(">Juan<"))
         Probar(Pedir(obj_Admin, str_Pagina, Enviar(str_Html, "btn_Borrar=Borrar")).StartsWith("/usuarios.aspx?Orden=2") And Not Pedir(obj_Admin, str_Pagina).Contains(">Juan<"))
         Console.WriteLine(int_Pasadas & " passed, " & int_Fallidas & " failed")
